@@ -28,6 +28,7 @@ Partial Class MainWnd
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents LabelNoiParts As System.Windows.Forms.Label
     Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents btnSelectionFilter As System.Windows.Forms.Button
 
     ' Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -42,6 +43,7 @@ Partial Class MainWnd
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.btnRefresh = New System.Windows.Forms.Button
+        Me.btnSelectionFilter = New System.Windows.Forms.Button
         Me.LabelNoiParts = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
@@ -101,6 +103,7 @@ Partial Class MainWnd
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.btnRefresh)
+        Me.GroupBox2.Controls.Add(Me.btnSelectionFilter)
         Me.GroupBox2.Controls.Add(Me.LabelNoiParts)
         Me.GroupBox2.Controls.Add(Me.Label6)
         Me.GroupBox2.Controls.Add(Me.Label5)
@@ -125,6 +128,14 @@ Partial Class MainWnd
         Me.btnRefresh.Size = New System.Drawing.Size(96, 24)
         Me.btnRefresh.TabIndex = 18
         Me.btnRefresh.Text = "Refresh list"
+        '
+        'btnSelectionFilter
+        '
+        Me.btnSelectionFilter.Location = New System.Drawing.Point(553, 28)
+        Me.btnSelectionFilter.Name = "btnSelectionFilter"
+        Me.btnSelectionFilter.Size = New System.Drawing.Size(112, 24)
+        Me.btnSelectionFilter.TabIndex = 19
+        Me.btnSelectionFilter.Text = "Selection filter..."
         '
         'LabelNoiParts
         '

@@ -61,9 +61,7 @@ Public Class MainWnd
 
             If oApp Is Nothing Then
                 ' If not active, then start a new one and make it invisible
-                Dim oVersion As System.Type
-                oVersion = System.Type.GetTypeFromProgID("Inventor.Application")
-                oApp = System.Activator.CreateInstance(oVersion)
+                oApp = CreateObject("Inventor.Application")
                 ' Set to invisible
                 oApp.Visible = False
                 ' This marks the instance as ours, so closing the form quits it. A user's running
@@ -204,11 +202,11 @@ Public Class MainWnd
             End If
 
             ' The path is built with a single separator: "C:\Work\" and "C:\Work" both give
-            ' "C:\Work\OldVersions".
-            If strRootDir.EndsWith("\") Then
+            ' "C:\Work\OldVersions" (the separator is "/" under Mono).
+            If strRootDir.EndsWith(Path.DirectorySeparatorChar) Then
                 strOlds = strRootDir + "OldVersions"
             Else
-                strOlds = strRootDir + "\OldVersions"
+                strOlds = strRootDir + Path.DirectorySeparatorChar + "OldVersions"
             End If
 
             ' GetDirectories returns full paths, which is what the comparison with strOlds needs.
@@ -280,12 +278,16 @@ Public Class MainWnd
                         oNewItem.SubItems.Add(strItemText)
                         data.strDisplayName = strItemText
 
-                        ' This keeps the folder and drops the last backslash and the file name,
+                        ' This keeps the folder and drops the last separator and the file name,
                         ' e.g. "C:\Work\Bracket.ipt" becomes "C:\Work". The update handler adds
-                        ' the backslash back.
-                        strItemText = oPartDoc.FullFileName.Remove(oPartDoc.FullFileName.LastIndexOf("\"), oPartDoc.FullFileName.Length - oPartDoc.FullFileName.LastIndexOf("\"))
+                        ' the separator back.
+                        strItemText = oPartDoc.FullFileName.Remove(oPartDoc.FullFileName.LastIndexOf(Path.DirectorySeparatorChar), oPartDoc.FullFileName.Length - oPartDoc.FullFileName.LastIndexOf(Path.DirectorySeparatorChar))
                         oNewItem.SubItems.Add(strItemText)
                         data.strFullFileName = oPartDoc.FullFileName
+
+                        ' Inventor keeps the part and stock numbers in this property set.
+                        data.strPartNumber = oPartDoc.PropertySets.Item("Design Tracking Properties").Item("Part Number").Value
+                        data.strStockNumber = oPartDoc.PropertySets.Item("Design Tracking Properties").Item("Stock Number").Value
 
                         lvDrawData.Items.Add(oNewItem)
 
@@ -377,6 +379,9 @@ Public Class MainWnd
                     cbProjectPath.SelectedIndex = iIndex
                 Else
                     cbProjectPath.Items.Insert(0, OpenFileDialog1.FileName)
+                    ' Mono keeps the selected index through an insert, so with index 0 selected the
+                    ' line below raises no event and the new project must be scanned here.
+                    If cbProjectPath.SelectedIndex = 0 Then cbProjectPath_SelectedIndexChanged(sender, e)
                     cbProjectPath.SelectedIndex = 0
 
                 End If
@@ -425,7 +430,7 @@ Public Class MainWnd
                         ' Name column (SubItems(1)). SubItems(0) is the checkbox column. The
                         ' result equals the cache key only when the display name is the file name
                         ' with its extension, e.g. "C:\Work" + "\" + "Bracket.ipt".
-                        strFileName = listItem.SubItems(2).Text + "\" + listItem.SubItems(1).Text
+                        strFileName = listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text
 
                         Dim oPartDoc As Inventor.PartDocument = CType(oApp.Documents.Open(strFileName, False), Inventor.PartDocument)
 
@@ -492,7 +497,7 @@ NextItem:
                     ' Now cache the status and display status information
                     If plist IsNot Nothing Then
                         Dim itemData As CacheData = New CacheData()
-                        Dim objData As Object = plist(listItem.SubItems(2).Text + "\" + listItem.SubItems(1).Text)
+                        Dim objData As Object = plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text)
                         Dim oPart As CacheData = CType(objData, CacheData)
 
                         itemData = oPart
@@ -508,7 +513,7 @@ NextItem:
                         End If
 
 
-                        plist(listItem.SubItems(2).Text + "\" + listItem.SubItems(1).Text) = itemData
+                        plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text) = itemData
 
                     End If
                 End If
@@ -565,7 +570,7 @@ NextItem:
 
                         listItem.SubItems.Add(data.strDisplayName)
 
-                        strText = data.strFullFileName.Remove(data.strFullFileName.LastIndexOf("\"), data.strFullFileName.Length - data.strFullFileName.LastIndexOf("\"))
+                        strText = data.strFullFileName.Remove(data.strFullFileName.LastIndexOf(Path.DirectorySeparatorChar), data.strFullFileName.Length - data.strFullFileName.LastIndexOf(Path.DirectorySeparatorChar))
                         listItem.SubItems.Add(strText)
 
                         lvDrawData.Items.Add(listItem)
@@ -614,6 +619,38 @@ NextItem:
             For Each item In lvDrawData.Items
                 item.Checked = False
             Next
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub btnSelectionFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectionFilter.Click
+        Try
+            Dim oFilterForm As New SelectionFilterForm()
+            If oFilterForm.ShowDialog(Me) <> DialogResult.OK Then Return
+
+            If oFilterForm.radSelectAll.Checked Then
+                btSelectAll_Click(sender, e)
+            ElseIf oFilterForm.radUnselectAll.Checked Then
+                btDeselectAll_Click(sender, e)
+            Else
+                Dim strProjectName As String = CType(cbProjectPath.SelectedItem, String)
+                If strProjectName.EndsWith(" --- (ACTIVE PROJECT)") Then
+                    strProjectName = strProjectName.Substring(0, strProjectName.IndexOf(" --- (ACTIVE PROJECT)"))
+                End If
+                Dim plist As SortedList = CType(oMap(strProjectName), SortedList)
+
+                ' A row is checked when its part's chosen number is empty, and cleared otherwise.
+                Dim listItem As ListViewItem
+                For Each listItem In lvDrawData.Items
+                    Dim data As CacheData = CType(plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text), CacheData)
+                    If oFilterForm.radSelectAllEmptyPartNumber.Checked Then
+                        listItem.Checked = String.IsNullOrEmpty(data.strPartNumber)
+                    Else
+                        listItem.Checked = String.IsNullOrEmpty(data.strStockNumber)
+                    End If
+                Next
+            End If
         Catch ex As Exception
 
         End Try
