@@ -489,7 +489,8 @@ Public Class MainWnd
                         ' and the catch both pass over this line.
                         listItem.Checked = False
                     Catch ex As Exception
-
+                        ' Opening the part failed, so the cache step records the failure.
+                        listItem.BackColor = Color.Red
                     End Try
 ' This is reached after a normal pass, after the jump for a part that did not open, and after the
 ' catch above. So every checked row reaches the cache step.

@@ -147,6 +147,15 @@ Public Class MainWndTests
         Choose("Beta")
         Assert.Equal(strExpected, strUpdated.Select(AddressOf Row).ToArray())
         Assert.Equal("Plate.ipt|" + Dir("shared") + "|True|White", Row("Plate.ipt"))
+
+        ' A part that no longer opens turns red and keeps its check, in the cache too.
+        File.Delete(Dir("beta/Bracket.ipt"))
+        oWnd.lvDrawData.Items.Cast(Of ListViewItem)().Single(Function(r) r.SubItems(1).Text = "Bracket.ipt").Checked = True
+        oWnd.btUpdate.PerformClick()
+        Assert.Equal("Bracket.ipt|" + Dir("beta") + "|True|Red", Row("Bracket.ipt"))
+        Choose("Alpha")
+        Choose("Beta")
+        Assert.Equal("Bracket.ipt|" + Dir("beta") + "|True|Red", Row("Bracket.ipt"))
     End Sub
 
     <Fact>
