@@ -286,8 +286,9 @@ Public Class MainWnd
                         data.strFullFileName = oPartDoc.FullFileName
 
                         ' Inventor keeps the part and stock numbers in this property set.
-                        data.strPartNumber = oPartDoc.PropertySets.Item("Design Tracking Properties").Item("Part Number").Value
-                        data.strStockNumber = oPartDoc.PropertySets.Item("Design Tracking Properties").Item("Stock Number").Value
+                        Dim oDesignProps As Inventor.PropertySet = oPartDoc.PropertySets.Item("Design Tracking Properties")
+                        data.strPartNumber = oDesignProps.Item("Part Number").Value
+                        data.strStockNumber = oDesignProps.Item("Stock Number").Value
 
                         lvDrawData.Items.Add(oNewItem)
 
