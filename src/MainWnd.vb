@@ -259,7 +259,7 @@ Public Class MainWnd
 
                     ' False opens the part without a window.
                     oPartDoc = CType(oApp.Documents.Open(strFileName, False), Inventor.PartDocument)
-                    oCompDef = CType(oPartDoc.ComponentDefinition, Inventor.ComponentDefinition)
+                    oCompDef = oPartDoc.ComponentDefinition
 
                     ' If the part has derived components then add it to the list view
                     If oPartDoc IsNot Nothing And _
@@ -498,11 +498,7 @@ Public Class MainWnd
 NextItem:
                     ' Now cache the status and display status information
                     If plist IsNot Nothing Then
-                        Dim itemData As CacheData = New CacheData()
-                        Dim objData As Object = plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text)
-                        Dim oPart As CacheData = CType(objData, CacheData)
-
-                        itemData = oPart
+                        Dim itemData As CacheData = CType(plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text), CacheData)
 
                         itemData.bChecked = listItem.Checked
 
@@ -555,10 +551,7 @@ NextItem:
                 Dim i As Integer
                 For i = 0 To plist.Count - 1 Step 1
                     Try
-                        Dim objData As Object = plist.GetByIndex(i)
-                        Dim oData As CacheData = CType(objData, CacheData)
-
-                        data = oData
+                        data = CType(plist.GetByIndex(i), CacheData)
                         listItem = New ListViewItem()
                         listItem.Checked = data.bChecked
 
