@@ -15,7 +15,7 @@ Partial Class MainWnd
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents lvDrawData As System.Windows.Forms.ListView
+    Friend WithEvents lvPartData As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader0 As System.Windows.Forms.ColumnHeader
@@ -51,7 +51,7 @@ Partial Class MainWnd
         Me.Label3 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label1 = New System.Windows.Forms.Label
-        Me.lvDrawData = New System.Windows.Forms.ListView
+        Me.lvPartData = New System.Windows.Forms.ListView
         Me.ColumnHeader0 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
@@ -111,7 +111,7 @@ Partial Class MainWnd
         Me.GroupBox2.Controls.Add(Me.Label3)
         Me.GroupBox2.Controls.Add(Me.Label2)
         Me.GroupBox2.Controls.Add(Me.Label1)
-        Me.GroupBox2.Controls.Add(Me.lvDrawData)
+        Me.GroupBox2.Controls.Add(Me.lvPartData)
         Me.GroupBox2.Controls.Add(Me.btUpdate)
         Me.GroupBox2.Controls.Add(Me.btClose)
         Me.GroupBox2.Location = New System.Drawing.Point(14, 77)
@@ -199,23 +199,23 @@ Partial Class MainWnd
         Me.Label1.Size = New System.Drawing.Size(16, 15)
         Me.Label1.TabIndex = 10
         '
-        'lvDrawData
+        'lvPartData
         '
-        Me.lvDrawData.AllowColumnReorder = True
-        Me.lvDrawData.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.lvPartData.AllowColumnReorder = True
+        Me.lvPartData.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.lvDrawData.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.lvDrawData.CheckBoxes = True
-        Me.lvDrawData.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader0, Me.ColumnHeader1, Me.ColumnHeader2})
-        Me.lvDrawData.FullRowSelect = True
-        Me.lvDrawData.Location = New System.Drawing.Point(16, 62)
-        Me.lvDrawData.Name = "lvDrawData"
-        Me.lvDrawData.Size = New System.Drawing.Size(761, 382)
-        Me.lvDrawData.Sorting = System.Windows.Forms.SortOrder.Ascending
-        Me.lvDrawData.TabIndex = 7
-        Me.lvDrawData.UseCompatibleStateImageBehavior = False
-        Me.lvDrawData.View = System.Windows.Forms.View.Details
+        Me.lvPartData.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.lvPartData.CheckBoxes = True
+        Me.lvPartData.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader0, Me.ColumnHeader1, Me.ColumnHeader2})
+        Me.lvPartData.FullRowSelect = True
+        Me.lvPartData.Location = New System.Drawing.Point(16, 62)
+        Me.lvPartData.Name = "lvPartData"
+        Me.lvPartData.Size = New System.Drawing.Size(761, 382)
+        Me.lvPartData.Sorting = System.Windows.Forms.SortOrder.Ascending
+        Me.lvPartData.TabIndex = 7
+        Me.lvPartData.UseCompatibleStateImageBehavior = False
+        Me.lvPartData.View = System.Windows.Forms.View.Details
         '
         'ColumnHeader0
         '

@@ -22,8 +22,8 @@ Public Class MainWnd
     Private strActiveProject As String
     Private bFirstLoad As Boolean
 
-    Private strDrawFileNames() As String
-    Private lNoDrawFiles As Long
+    Private strPartFileNames() As String
+    Private lNoPartFiles As Long
 
     Private FileProgressForm As ProgressIndicatorForm
 
@@ -114,12 +114,12 @@ Public Class MainWnd
 
     End Sub
 
-    Private Sub GetDrawingFilesFromProject(ByVal strProjectFile As String)
+    Private Sub GetPartFilesFromProject(ByVal strProjectFile As String)
         Try
-            ' ReDim with (1) gives two empty slots. lNoDrawFiles counts only the slots actually
+            ' ReDim with (1) gives two empty slots. lNoPartFiles counts only the slots actually
             ' filled.
-            ReDim strDrawFileNames(1)
-            lNoDrawFiles = 0
+            ReDim strPartFileNames(1)
+            lNoPartFiles = 0
 
             ' Set active project to be current
             If strProjectFile.CompareTo(strActiveProject) Then
@@ -156,14 +156,14 @@ Public Class MainWnd
 
             oApp.FileLocations.Libraries(l, vLibrary, vLibTemplates)
 
-            GetDrawingFiles(strWorkspace)
+            GetPartFiles(strWorkspace)
 
             For i = 0 To (vTemplateDirs.Length - 1) Step 1
-                GetDrawingFiles(CType(vTemplateDirs.GetValue(i), String))
+                GetPartFiles(CType(vTemplateDirs.GetValue(i), String))
             Next i
 
             For i = 0 To (vLibTemplates.Length - 1) Step 1
-                GetDrawingFiles(CType(vLibTemplates.GetValue(i), String))
+                GetPartFiles(CType(vLibTemplates.GetValue(i), String))
             Next i
 
         Catch ex As Exception
@@ -171,7 +171,7 @@ Public Class MainWnd
         End Try
     End Sub
 
-    Private Sub GetDrawingFiles(ByVal strRootDir As String)
+    Private Sub GetPartFiles(ByVal strRootDir As String)
         Try
             ' An empty location is skipped, such as a project without a workspace.
             If strRootDir.Length = 0 Then Return
@@ -191,14 +191,14 @@ Public Class MainWnd
             If iFiles > 0 Then
                 ' The array grows only when the free slots cannot hold the new files. Example:
                 ' starting with two unused slots, five files give a length of 2 + 5 = 7. Length
-                ' can therefore be larger than lNoDrawFiles.
-                If iFiles > strDrawFileNames.Length - lNoDrawFiles Then
-                    ReDim Preserve strDrawFileNames(strDrawFileNames.Length + iFiles - 1)
+                ' can therefore be larger than lNoPartFiles.
+                If iFiles > strPartFileNames.Length - lNoPartFiles Then
+                    ReDim Preserve strPartFileNames(strPartFileNames.Length + iFiles - 1)
                 End If
-                For i = lNoDrawFiles To lNoDrawFiles + iFiles - 1 Step 1
-                    strDrawFileNames(i) = vFiles(i - lNoDrawFiles)
+                For i = lNoPartFiles To lNoPartFiles + iFiles - 1 Step 1
+                    strPartFileNames(i) = vFiles(i - lNoPartFiles)
                 Next i
-                lNoDrawFiles = lNoDrawFiles + iFiles
+                lNoPartFiles = lNoPartFiles + iFiles
             End If
 
             ' The path is built with a single separator: "C:\Work\" and "C:\Work" both give
@@ -216,7 +216,7 @@ Public Class MainWnd
                 ' CompareTo is nonzero whenever the names differ. So only a folder whose full path
                 ' equals strOlds exactly is skipped, together with its whole subtree.
                 If strNewDirectory.CompareTo(strOlds) Then
-                    GetDrawingFiles(strNewDirectory)
+                    GetPartFiles(strNewDirectory)
                 End If
             Next strNewDirectory
 
@@ -245,17 +245,17 @@ Public Class MainWnd
                 oMap(strActiveProject) = srtList
             End If
 
-            FileProgressForm.FileProgressBar.Maximum = strDrawFileNames.Length
+            FileProgressForm.FileProgressBar.Maximum = strPartFileNames.Length
             ' This suppresses Inventor dialogs while many files are opened in a row.
             oApp.SilentOperation = True
 
             lFiles = 0
-            For Each strFileName In strDrawFileNames
+            For Each strFileName In strPartFileNames
                 Try
                     FileProgressForm.FileProgressBar.PerformStep()
                     lFiles = lFiles + 1
                     FileProgressForm.Text = _
-                        "Processing files: " + CType(lFiles, String) + " of " + CType(strDrawFileNames.Length, String)
+                        "Processing files: " + CType(lFiles, String) + " of " + CType(strPartFileNames.Length, String)
 
                     ' False opens the part without a window.
                     oPartDoc = CType(oApp.Documents.Open(strFileName, False), Inventor.PartDocument)
@@ -290,7 +290,7 @@ Public Class MainWnd
                         data.strPartNumber = oDesignProps.Item("Part Number").Value
                         data.strStockNumber = oDesignProps.Item("Stock Number").Value
 
-                        lvDrawData.Items.Add(oNewItem)
+                        lvPartData.Items.Add(oNewItem)
 
                         ' The SortedList indexer returns Nothing for a missing key. A rescan
                         ' therefore replaces an existing entry instead of calling Add, which
@@ -310,7 +310,7 @@ Public Class MainWnd
                 End Try
             Next strFileName
 
-            LabelNoiParts.Text = "No of part files in project = " + CType(lvDrawData.Items.Count, String)
+            LabelNoiParts.Text = "No of part files in project = " + CType(lvPartData.Items.Count, String)
             oApp.SilentOperation = False
         Catch ex As Exception
 
@@ -421,8 +421,8 @@ Public Class MainWnd
             Dim listItem As ListViewItem
             Dim strFileName As String
 
-            For i = 0 To lvDrawData.Items.Count - 1 Step 1
-                listItem = lvDrawData.Items.Item(i)
+            For i = 0 To lvPartData.Items.Count - 1 Step 1
+                listItem = lvPartData.Items.Item(i)
 
                 If listItem.Checked Then
                     Try
@@ -528,7 +528,7 @@ NextItem:
         If bFirstLoad = True Then
             Return
         End If
-        lvDrawData.Items.Clear()
+        lvPartData.Items.Clear()
         Dim strProjectName As String
         strProjectName = CType(cbProjectPath.SelectedItem, String)
 
@@ -568,12 +568,12 @@ NextItem:
                         strText = data.strFullFileName.Remove(data.strFullFileName.LastIndexOf(Path.DirectorySeparatorChar), data.strFullFileName.Length - data.strFullFileName.LastIndexOf(Path.DirectorySeparatorChar))
                         listItem.SubItems.Add(strText)
 
-                        lvDrawData.Items.Add(listItem)
+                        lvPartData.Items.Add(listItem)
                     Catch ex As Exception
 
                     End Try
                 Next i
-                LabelNoiParts.Text = "No of part files in project = " + CType(lvDrawData.Items.Count, String)
+                LabelNoiParts.Text = "No of part files in project = " + CType(lvPartData.Items.Count, String)
             Catch ex As Exception
 
             End Try
@@ -585,7 +585,7 @@ NextItem:
                 FileProgressForm = New ProgressIndicatorForm()
                 FileProgressForm.Show()
 
-                GetDrawingFilesFromProject(strProjectName)
+                GetPartFilesFromProject(strProjectName)
                 GetNamesinListForActiveProject()
 
                 FileProgressForm.Close()
@@ -600,7 +600,7 @@ NextItem:
     Private Sub btSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim item As ListViewItem
-            For Each item In lvDrawData.Items
+            For Each item In lvPartData.Items
                 item.Checked = True
             Next
         Catch ex As Exception
@@ -611,7 +611,7 @@ NextItem:
     Private Sub btDeselectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim item As ListViewItem
-            For Each item In lvDrawData.Items
+            For Each item In lvPartData.Items
                 item.Checked = False
             Next
         Catch ex As Exception
@@ -637,7 +637,7 @@ NextItem:
 
                 ' A row is checked when its part's chosen number is empty, and cleared otherwise.
                 Dim listItem As ListViewItem
-                For Each listItem In lvDrawData.Items
+                For Each listItem In lvPartData.Items
                     Dim data As CacheData = CType(plist(listItem.SubItems(2).Text + Path.DirectorySeparatorChar + listItem.SubItems(1).Text), CacheData)
                     If oFilterForm.radSelectAllEmptyPartNumber.Checked Then
                         listItem.Checked = String.IsNullOrEmpty(data.strPartNumber)
@@ -656,16 +656,16 @@ NextItem:
     End Sub
 
 
-    Private Sub lvDrawData_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvDrawData.ColumnClick
+    Private Sub lvPartData_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvPartData.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
-        lvDrawData.ListViewItemSorter = New ListViewItemComparer(e.Column)
-        lvDrawData.Sort()
+        lvPartData.ListViewItemSorter = New ListViewItemComparer(e.Column)
+        lvPartData.Sort()
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        lvDrawData.Items.Clear()
+        lvPartData.Items.Clear()
         Dim strProjectName As String
         strProjectName = CType(cbProjectPath.SelectedItem, String)
 
@@ -679,7 +679,7 @@ NextItem:
             FileProgressForm = New ProgressIndicatorForm()
             FileProgressForm.Show()
 
-            GetDrawingFilesFromProject(strProjectName)
+            GetPartFilesFromProject(strProjectName)
             GetNamesinListForActiveProject()
 
             FileProgressForm.Close()

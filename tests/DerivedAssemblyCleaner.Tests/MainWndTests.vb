@@ -51,7 +51,7 @@ Public Class MainWndTests
 
     ' Each row as "name|folder|checked|color", in the order shown.
     Private Function Rows() As String()
-        Return oWnd.lvDrawData.Items.Cast(Of ListViewItem)().Select(Function(r) _
+        Return oWnd.lvPartData.Items.Cast(Of ListViewItem)().Select(Function(r) _
             String.Join("|", r.SubItems(1).Text, r.SubItems(2).Text, r.Checked, r.BackColor.Name)).ToArray()
     End Function
 
@@ -126,7 +126,7 @@ Public Class MainWndTests
         For Each strPart As String In {"beta/Bracket.ipt", "beta/sub/Deep.ipt", "shared/Plate.ipt", "lib/Broken.ipt"}
             File.SetLastWriteTime(Dir(strPart), dtOld)
         Next
-        oWnd.lvDrawData.Items.Cast(Of ListViewItem)().Single(Function(r) r.SubItems(1).Text = "Plate.ipt").Checked = False
+        oWnd.lvPartData.Items.Cast(Of ListViewItem)().Single(Function(r) r.SubItems(1).Text = "Plate.ipt").Checked = False
 
         oWnd.btUpdate.PerformClick()
 
@@ -150,7 +150,7 @@ Public Class MainWndTests
 
         ' A part that no longer opens turns red and keeps its check, in the cache too.
         File.Delete(Dir("beta/Bracket.ipt"))
-        oWnd.lvDrawData.Items.Cast(Of ListViewItem)().Single(Function(r) r.SubItems(1).Text = "Bracket.ipt").Checked = True
+        oWnd.lvPartData.Items.Cast(Of ListViewItem)().Single(Function(r) r.SubItems(1).Text = "Bracket.ipt").Checked = True
         oWnd.btUpdate.PerformClick()
         Assert.Equal("Bracket.ipt|" + Dir("beta") + "|True|Red", Row("Bracket.ipt"))
         Choose("Alpha")
@@ -163,10 +163,10 @@ Public Class MainWndTests
         Choose("Beta")
         Dim oOnColumnClick As MethodInfo = GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
 
-        oOnColumnClick.Invoke(oWnd.lvDrawData, {New ColumnClickEventArgs(1)})
+        oOnColumnClick.Invoke(oWnd.lvPartData, {New ColumnClickEventArgs(1)})
         Assert.Equal({"Bracket.ipt", "Broken.ipt", "Deep.ipt", "Plate.ipt"}, Rows().Select(Function(r) r.Split("|"c)(0)).ToArray())
 
-        oOnColumnClick.Invoke(oWnd.lvDrawData, {New ColumnClickEventArgs(2)})
+        oOnColumnClick.Invoke(oWnd.lvPartData, {New ColumnClickEventArgs(2)})
         Assert.Equal({Dir("beta"), Dir(Path.Combine("beta", "sub")), Dir("lib"), Dir("shared")}, Rows().Select(Function(r) r.Split("|"c)(1)).ToArray())
     End Sub
 
@@ -205,7 +205,7 @@ Public Class MainWndTests
         Dim oApp As Inventor.Application = CType(GetType(MainWnd).GetField("oApp", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oSecond), Inventor.Application)
         oSecond.cbProjectPath.SelectedIndex = 2
         oSecond.btUpdate.PerformClick()
-        Assert.Equal(Color.Red, oSecond.lvDrawData.Items(0).BackColor)
+        Assert.Equal(Color.Red, oSecond.lvPartData.Items(0).BackColor)
         Assert.NotEmpty(oApp.Documents)
 
         oSecond.Close()
